@@ -1,0 +1,132 @@
+Imports System.IO
+Imports System.IO.File
+Imports System.IO.Path
+Imports System.Reflection.Assembly
+Imports System.Environment
+
+Public Class Parsear
+    Dim dtFechaSistema As Date
+    Dim strFile As String
+    Dim strMensaje As String
+    Dim FileWriter As StreamWriter = Nothing
+    Dim FileReader As StreamReader
+    Dim strHash As String
+    Dim strHashCalculado As String
+    Dim blnResultado As Boolean
+    Dim strContenidoArchivo As String
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal strArchivo As String)
+        _File = strArchivo
+    End Sub
+
+    Public Property _File() As String
+        Get
+            Return strFile
+        End Get
+        Set(ByVal value As String)
+            strFile = value
+            If Not My.Computer.FileSystem.FileExists(value) Then
+                strMensaje = "Este archivo no existe."
+                Throw New Exception(strMensaje)
+            End If
+            Call LeerArchivo()
+        End Set
+    End Property
+
+    Public ReadOnly Property _Mensaje() As String
+        Get
+            Return strMensaje
+        End Get
+    End Property
+    Public ReadOnly Property _ContenidoArchivo() As String
+        Get
+            Return strContenidoArchivo
+        End Get
+    End Property
+    Public ReadOnly Property _Hash() As String
+        Get
+            Return strHash
+        End Get
+    End Property
+    Public ReadOnly Property _Resultado() As Boolean
+        Get
+            Return blnResultado
+        End Get
+    End Property
+
+    Public Function LeerArchivo() As Boolean
+        Try
+            Dim arrArchivo() As String
+            Dim CurrentExecuteablePath As String
+            Dim strPath As String
+            Dim data As String
+            Dim strArchivoTemporal As String
+            Dim strDirActual As String
+            arrArchivo = File.ReadAllLines(strFile)
+
+            If arrArchivo.Length < 1 Then
+                Return False
+            Else
+                CurrentExecuteablePath = GetDirectoryName(GetCallingAssembly().Location)
+                strDirActual = CurrentDirectory
+                strHash = arrArchivo(arrArchivo.Length - 1).ToString
+                strArchivoTemporal = CurrentExecuteablePath & "\ValidEntFin.txt"
+
+                FileReader = New StreamReader(strFile)
+                FileWriter = New StreamWriter(strArchivoTemporal)
+                data = FileReader.ReadLine
+                If data IsNot Nothing Then
+                    FileWriter.WriteLine(data)
+                End If
+                While Not data Is Nothing
+                    data = FileReader.ReadLine
+                    If data IsNot Nothing AndAlso data <> strHash Then
+                        FileWriter.WriteLine(data)
+                    End If
+                End While
+                FileWriter.Flush()
+                FileWriter.Close()
+                FileWriter = Nothing
+
+                FileReader.Close()
+                FileReader = Nothing
+
+                FileReader = New StreamReader(strArchivoTemporal)
+                strContenidoArchivo = FileReader.ReadToEnd
+                FileReader.Close()
+                FileReader = Nothing
+                If (Exists(strArchivoTemporal)) Then
+                    Delete(strArchivoTemporal)
+                End If
+
+                blnResultado = True
+                Return True
+            End If
+
+        Catch ex As Exception
+            strMensaje = ex.Message
+            blnResultado = False
+            Return False
+        End Try
+    End Function
+
+    Private Function GetSHA1HashData(ByVal data As String, ByVal datFecha As Date) As String
+        Dim oSHA1Hasher As System.Security.Cryptography.SHA1 = System.Security.Cryptography.SHA1.Create
+        Dim hashValue() As Byte
+        Dim returnValue As System.Text.StringBuilder
+        Dim strFecha As String
+        Dim i As Integer
+        strFecha = Format(datFecha, "dd/MM/yyyy HH:mm:ss")
+        data = "DGII" & data & "DGII" & Format(datFecha, "dd/MM/yyyy HH:mm:ss")
+        hashValue = oSHA1Hasher.ComputeHash(System.Text.Encoding.Default.GetBytes(data))
+        returnValue = New System.Text.StringBuilder()
+        For i = 0 To hashValue.Length - 1
+            returnValue.Append(hashValue(i).ToString("X2"))
+        Next
+        Return returnValue.ToString()
+    End Function
+    
+End Class
