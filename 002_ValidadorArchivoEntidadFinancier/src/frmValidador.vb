@@ -283,6 +283,36 @@ Public Class frmValidador
 
     End Sub
 
+    ''' <summary>
+    ''' Prepares the form for the chosen file (none when the form loads): opens its reader,
+    ''' counts its lines, takes the system date of the stamp and lets DoWork create a new
+    ''' output file.
+    ''' </summary>
+    Private Sub IniciarFormulario()
+
+        LimpiarResultados()
+
+        lngErrores = 0
+        intLinea = 0
+        lngTotalLinea = 0
+        strBMensaje.Length = 0
+        strProcesoInfo = String.Empty
+        Me.FileWriter = Nothing
+
+        dtFechaSistema = Now
+        strfechaSistema = Format(dtFechaSistema, "dd/MM/yyyy HH:mm:ss")
+
+        If Not String.IsNullOrEmpty(sMyFile) Then
+            lngTotalLinea = File.ReadAllLines(sMyFile).LongLength
+            Me.FileReader = New StreamReader(sMyFile)
+        End If
+
+        Me.pgbProceso.Maximum = CInt(lngTotalLinea)
+        Me.lblTotalLineas.Text = Format(lngTotalLinea, "##,##0")
+        PresentarInfoApp()
+
+    End Sub
+
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
         If e.Cancelled Then
@@ -292,6 +322,7 @@ Public Class frmValidador
         Else
             Me.lblresultlabel.Text = "Proceso Terminado"
         End If
+        PresentarInfoApp()
 
     End Sub
 
@@ -362,7 +393,11 @@ Public Class frmValidador
 
                         intLinea += 1
 
-                        worker.ReportProgress(CInt(((intLinea / lngTotalLinea) * 100)))
+                        ' Reported only when the percentage changes: a report for every line floods
+                        ' the form's queue, which then takes no click (Cancelar) until it drains.
+                        If CInt(((intLinea / lngTotalLinea) * 100)) <> CInt((((intLinea - 1) / lngTotalLinea) * 100)) Then
+                            worker.ReportProgress(CInt(((intLinea / lngTotalLinea) * 100)))
+                        End If
                         strProcesoInfo = "Validando Línea No." & Format(intLinea, "##,##0") & " de " & Format(lngTotalLinea, "##,##0")
 
                         ' An empty line ends the run at once; the closing and compression steps
