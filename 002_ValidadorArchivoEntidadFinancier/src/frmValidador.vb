@@ -303,7 +303,7 @@ Public Class frmValidador
         strfechaSistema = Format(dtFechaSistema, "dd/MM/yyyy HH:mm:ss")
 
         If Not String.IsNullOrEmpty(sMyFile) Then
-            lngTotalLinea = File.ReadAllLines(sMyFile).LongLength
+            lngTotalLinea = File.ReadLines(sMyFile).LongCount()
             Me.FileReader = New StreamReader(sMyFile)
         End If
 
