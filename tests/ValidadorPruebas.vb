@@ -3,8 +3,22 @@
 Public Class ValidadorPruebas
 
     Private ReadOnly salida As String = Path.GetFullPath("ValidadorEntidadFinanciera")
-    Private ReadOnly mensajes As New List(Of String)
+    Private ReadOnly mensajes As New Dictionary(Of Form, String)
     Private Const privado As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    <Runtime.InteropServices.DllImport("libX11.so.6")>
+    Private Shared Function XOpenDisplay(ByVal nombre As IntPtr) As IntPtr
+    End Function
+
+    ' Under Mono the first connections to the X display fail now and then at the start of a
+    ' run, and Windows Forms stays unusable in the process when its own first one fails: one
+    ' connection is opened here, retried, and kept open.
+    Shared Sub New()
+        For intento As Integer = 1 To 50
+            If XOpenDisplay(IntPtr.Zero) <> IntPtr.Zero Then Exit For
+            Thread.Sleep(100)
+        Next
+    End Sub
 
     ' The PathFile that the program reads from its .config, pointed at a folder of the test.
     Private Function Abrir() As frmValidador
@@ -37,9 +51,9 @@ Public Class ValidadorPruebas
                 cancelar = False
             End If
             For Each caja As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                If caja IsNot form AndAlso caja.IsHandleCreated Then
-                    mensajes.Add(CStr(caja.GetType().GetField("msgbox_text", privado).GetValue(caja)))
-                    caja.Invoke(Sub() caja.Close())
+                If caja IsNot form AndAlso caja.IsHandleCreated AndAlso Not mensajes.ContainsKey(caja) Then
+                    mensajes.Add(caja, CStr(caja.GetType().GetField("msgbox_text", privado).GetValue(caja)))
+                    caja.BeginInvoke(New MethodInvoker(AddressOf caja.Close))
                 End If
             Next
             Thread.Sleep(10)
@@ -78,7 +92,7 @@ Public Class ValidadorPruebas
                 End Using
                 Assert.False(File.Exists(Path.ChangeExtension(zip, ".txt")))
                 Assert.Equal("", form.txtMensaje.Text)
-                Assert.EndsWith(rnc & "_202611.zip", Assert.Single(mensajes))
+                Assert.EndsWith(rnc & "_202611.zip", Assert.Single(mensajes.Values))
                 mensajes.Clear()
             Next
         End Using
