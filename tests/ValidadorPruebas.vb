@@ -89,6 +89,9 @@ Public Class ValidadorPruebas
                     Dim leidas() As String = lector.ReadToEnd().Split({Environment.NewLine}, StringSplitOptions.None)
                     Assert.Equal(lineas, leidas.Take(3))
                     Assert.Matches("^\d{4}100\d{3}[0-9A-F]{40}\d{7}$", leidas(3))
+                    ' The stamp's SHA1 covers the validated lines, not only the date.
+                    Dim fecha As Date = CDate(GetType(frmValidador).GetField("dtFechaSistema", privado).GetValue(form))
+                    Assert.Contains(FileEntFinParser.OblemexEncriptor.GetSHA1HashData(String.Concat(lineas.Select(Function(l) l & Environment.NewLine)), fecha), leidas(3))
                 End Using
                 Assert.False(File.Exists(Path.ChangeExtension(zip, ".txt")))
                 Assert.Equal("", form.txtMensaje.Text)
@@ -124,6 +127,34 @@ Public Class ValidadorPruebas
 
             Assert.Equal("Línea No.1 - La Estructura del Identificador del Tipo de Línea 1 es invalido.", form.txtMensaje.Text.Trim())
             Assert.Equal("1", form.lblLineaActual.Text)
+        End Using
+    End Sub
+
+    ' A blank line or a detail line with the wrong number of fields stops the run: the lines
+    ' validated before it are in the closed .txt file.
+    <Fact>
+    Public Sub UnaLineaQueDetieneLaValidacionCierraLosArchivos()
+        Using form As frmValidador = Abrir()
+            Dim validas() As String = {"1||101000007||202611", "2||1||101000007||Empresa Uno||1500.50||20261105"}
+            For Each detiene As String In {"", "2||2||130000001||200||20261130"}
+                Elegir(form, validas.Concat({detiene, "2||3||130000001||Empresa Dos||200||20261130"}))
+                Validar(form)
+
+                Assert.Equal(validas, File.ReadAllLines(Path.Combine(salida, "101000007_202611.txt")))
+            Next
+        End Using
+    End Sub
+
+    ' A failure while writing ends the run as an error, not as a finished process.
+    <Fact>
+    Public Sub UnErrorAlEscribirSeMuestraComoError()
+        Using form As frmValidador = Abrir()
+            Elegir(form, {"1||101000007||202611", "2||1||101000007||Empresa Uno||1500.50||20261105"})
+            Directory.CreateDirectory(Path.Combine(salida, "101000007_202611.txt"))
+            Validar(form)
+
+            Assert.StartsWith("Error: ", form.lblresultlabel.Text)
+            Assert.Single(mensajes)
         End Using
     End Sub
 

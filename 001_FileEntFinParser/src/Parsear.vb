@@ -107,6 +107,8 @@ Public Class Parsear
             End If
 
         Catch ex As Exception
+            If FileReader IsNot Nothing Then FileReader.Close()
+            If FileWriter IsNot Nothing Then FileWriter.Close()
             strMensaje = ex.Message
             blnResultado = False
             Return False

@@ -49,6 +49,7 @@ Public Class frmValidador
     Private Sub btnArchivoFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnArchivoFind.Click
 
         Dim chooseFileDialog As New OpenFileDialog
+        bExOccured = False
 
         Try
 
@@ -107,7 +108,7 @@ Public Class frmValidador
 
             Dim strRncTemp = Trim(strRnc)
 
-            If (strRncTemp.Length < 9 Or Not IsNumeric(strRncTemp)) Or strRncTemp.Length > 11 Then
+            If (strRncTemp.Length < 9 Or Not IsNumeric(strRncTemp)) Or strRncTemp.Length > 11 Or strRncTemp.Length = 10 Then
                 Return False
             End If
 
@@ -119,8 +120,8 @@ Public Class frmValidador
 
             ' The last character is the check digit and the rest is the body. GenDV returns an
             ' Integer, so VB compares it with the one-character string as a number. Lengths 9 and
-            ' 11 give bodies of 8 and 10 digits; a 10-character value has a 9-digit body, for
-            ' which GenDV returns 0.
+            ' 11 give bodies of 8 and 10 digits; a 10-character value is refused above, as GenDV
+            ' has no rule for a 9-digit body.
             If GenDV_Para_Republica_Dominicana(strRncTemp.Substring(0, strRncTemp.Length - 1)) <> propuesto Then
                 Return False
             End If
@@ -337,7 +338,8 @@ Public Class frmValidador
         ' "0,0" pads to at least two digits, so 5 shows as "05", while PresentarInfoApp's "##,##0"
         ' shows "5".
         Me.lblLineaActual.Text = intLinea.ToString("0,0")
-        Me.txtMensaje.Text = strBMensaje.ToString
+        ' The worker's copy of the messages: strBMensaje itself may be growing on its thread.
+        Me.txtMensaje.Text = CStr(e.UserState)
 
     End Sub
 
@@ -396,12 +398,12 @@ Public Class frmValidador
                         ' Reported only when the percentage changes: a report for every line floods
                         ' the form's queue, which then takes no click (Cancelar) until it drains.
                         If CInt(((intLinea / lngTotalLinea) * 100)) <> CInt((((intLinea - 1) / lngTotalLinea) * 100)) Then
-                            worker.ReportProgress(CInt(((intLinea / lngTotalLinea) * 100)))
+                            worker.ReportProgress(CInt(((intLinea / lngTotalLinea) * 100)), strBMensaje.ToString)
                         End If
                         strProcesoInfo = "Validando Línea No." & Format(intLinea, "##,##0") & " de " & Format(lngTotalLinea, "##,##0")
 
-                        ' An empty line ends the run at once; the closing and compression steps
-                        ' below are not reached.
+                        ' An empty line ends the run at once; the Finally below closes the files,
+                        ' and the stamping and compression steps are not reached.
                         If sInputLine = String.Empty Then
                             Exit Sub
                         End If
@@ -444,13 +446,13 @@ Public Class frmValidador
                                 Me.strRNC = aPipes(1).Trim
 
                                 'Si el formato es yyyymm se debe pasar día 01 para validar la fecha
-                                If Val(aPipes(2).Trim.Substring(0, 4)) < 2011 Then
+                                If Val(Mid(aPipes(2).Trim, 1, 4)) < 2011 Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
                                     strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Año del Identificador del Tipo de Línea 1 es invalido.")
                                 End If
 
-                                If Val(aPipes(2).Trim.Substring(4, 2)) < 1 Or Val(aPipes(2).Trim.Substring(4, 2)) > 12 Then
+                                If Val(Mid(aPipes(2).Trim, 5, 2)) < 1 Or Val(Mid(aPipes(2).Trim, 5, 2)) > 12 Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
                                     strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Mes del Identificador del Tipo de Línea 1 es invalido.")
@@ -599,6 +601,10 @@ Public Class frmValidador
             ' closed without the stamp and left uncompressed.
             If lngErrores <= 0 AndAlso strBMensaje.ToString = String.Empty Then
 
+                ' The read loop left the reader at the end; it goes back to the start so the hash
+                ' covers the file's text.
+                Me.FileReader.BaseStream.Position = 0
+                Me.FileReader.DiscardBufferedData()
                 strHash = OblemexEncriptor.GetSHA1HashData(Me.FileReader.ReadToEnd, dtFechaSistema)
 
                 ' strfechaSistema must be at least 19 characters. The trailer places fixed
@@ -650,6 +656,13 @@ Public Class frmValidador
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, strNombreSistemas)
+            ' Rethrown so RunWorkerCompleted shows the error instead of "Proceso Terminado".
+            Throw
+
+        Finally
+            ' Every way out of the run, an early Exit Sub or an error included, closes both files.
+            If Not Me.FileReader Is Nothing Then Me.FileReader.Close()
+            If Not Me.FileWriter Is Nothing Then Me.FileWriter.Close()
         End Try
 
     End Sub
