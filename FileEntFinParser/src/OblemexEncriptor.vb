@@ -7,7 +7,7 @@ Public Class OblemexEncriptor
         Dim strFecha As String
         Dim i As Integer
         strFecha = Format(datFecha, "dd/MM/yyyy HH:mm:ss")
-        data = "DGII" & data & "DGII" & Format(datFecha, "dd/MM/yyyy HH:mm:ss")
+        data = "DGII" & data & "DGII" & strFecha
         hashValue = oSHA1Hasher.ComputeHash(System.Text.Encoding.Default.GetBytes(data))
         returnValue = New System.Text.StringBuilder()
         For i = 0 To hashValue.Length - 1

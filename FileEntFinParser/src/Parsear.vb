@@ -2,16 +2,13 @@ Imports System.IO
 Imports System.IO.File
 Imports System.IO.Path
 Imports System.Reflection.Assembly
-Imports System.Environment
 
 Public Class Parsear
-    Dim dtFechaSistema As Date
     Dim strFile As String
     Dim strMensaje As String
     Dim FileWriter As StreamWriter = Nothing
     Dim FileReader As StreamReader
     Dim strHash As String
-    Dim strHashCalculado As String
     Dim blnResultado As Boolean
     Dim strContenidoArchivo As String
 
@@ -61,18 +58,15 @@ Public Class Parsear
         Try
             Dim arrArchivo() As String
             Dim CurrentExecuteablePath As String
-            Dim strPath As String
             Dim data As String
             Dim strArchivoTemporal As String
-            Dim strDirActual As String
             arrArchivo = File.ReadAllLines(strFile)
 
             If arrArchivo.Length < 1 Then
                 Return False
             Else
                 CurrentExecuteablePath = GetDirectoryName(GetCallingAssembly().Location)
-                strDirActual = CurrentDirectory
-                strHash = arrArchivo(arrArchivo.Length - 1).ToString
+                strHash = arrArchivo(arrArchivo.Length - 1)
                 strArchivoTemporal = CurrentExecuteablePath & "\ValidEntFin.txt"
 
                 FileReader = New StreamReader(strFile)
