@@ -10,13 +10,13 @@ Public Class frmValidador
     Private bExOccured As Boolean
     Private sMyFile As String
     Private sInputLine As String
-    Private intLinea As Long
+    Private lngLinea As Long
     Private lngTotalLinea As Long
     Private lngErrores As Long
     ''' <summary>
     ''' Sequence number expected in the next detail line; DoWork resets it to 1.
     ''' </summary>
-    Private intSecLinea2 As Long
+    Private lngSecLinea2 As Long
     Private aPipes() As String
     Private dblValor As Double
     Private dtFechaTrans As Date
@@ -40,7 +40,7 @@ Public Class frmValidador
 
     Public Sub PresentarInfoApp()
         Me.lblErrores.Text = Format(lngErrores, "##,##0")
-        Me.lblLineaActual.Text = Format(intLinea, "##,##0")
+        Me.lblLineaActual.Text = Format(lngLinea, "##,##0")
         Me.txtMensaje.Text = strBMensaje.ToString
         Me.lblProcesoInfo.Text = strProcesoInfo
 
@@ -211,7 +211,7 @@ Public Class frmValidador
 
             ' The trailing backslash is needed because output names are built by plain
             ' concatenation with this path.
-            If Not CStr(strPathFileVEF.Substring(strPathFileVEF.Length - 1, 1)) = "\" Then
+            If Not strPathFileVEF.Substring(strPathFileVEF.Length - 1, 1) = "\" Then
                 strPathFileVEF += "\"
             End If
 
@@ -294,7 +294,7 @@ Public Class frmValidador
         LimpiarResultados()
 
         lngErrores = 0
-        intLinea = 0
+        lngLinea = 0
         lngTotalLinea = 0
         strBMensaje.Length = 0
         strProcesoInfo = String.Empty
@@ -333,11 +333,11 @@ Public Class frmValidador
         Me.lblProcesoInfo.Text = strProcesoInfo
         ' Value takes the line number, not the percentage, so pgbProceso.Maximum has to be at
         ' least the total line count or the assignment throws.
-        Me.pgbProceso.Value = CInt(intLinea)
+        Me.pgbProceso.Value = CInt(lngLinea)
         Me.lblErrores.Text = lngErrores.ToString("0,0")
         ' "0,0" pads to at least two digits, so 5 shows as "05", while PresentarInfoApp's "##,##0"
         ' shows "5".
-        Me.lblLineaActual.Text = intLinea.ToString("0,0")
+        Me.lblLineaActual.Text = lngLinea.ToString("0,0")
         ' The worker's copy of the messages: strBMensaje itself may be growing on its thread.
         Me.txtMensaje.Text = CStr(e.UserState)
 
@@ -358,8 +358,8 @@ Public Class frmValidador
         Try
 
             lngErrores = 0
-            intLinea = 0
-            intSecLinea2 = 1
+            lngLinea = 0
+            lngSecLinea2 = 1
 
             Me.strRNC = String.Empty
             Me.strPeriodo = String.Empty
@@ -393,14 +393,14 @@ Public Class frmValidador
 
                     If Not sInputLine Is Nothing Then
 
-                        intLinea += 1
+                        lngLinea += 1
 
                         ' Reported only when the percentage changes: a report for every line floods
                         ' the form's queue, which then takes no click (Cancelar) until it drains.
-                        If CInt(((intLinea / lngTotalLinea) * 100)) <> CInt((((intLinea - 1) / lngTotalLinea) * 100)) Then
-                            worker.ReportProgress(CInt(((intLinea / lngTotalLinea) * 100)), strBMensaje.ToString)
+                        If CInt(((lngLinea / lngTotalLinea) * 100)) <> CInt((((lngLinea - 1) / lngTotalLinea) * 100)) Then
+                            worker.ReportProgress(CInt(((lngLinea / lngTotalLinea) * 100)), strBMensaje.ToString)
                         End If
-                        strProcesoInfo = "Validando Línea No." & Format(intLinea, "##,##0") & " de " & Format(lngTotalLinea, "##,##0")
+                        strProcesoInfo = "Validando Línea No." & Format(lngLinea, "##,##0") & " de " & Format(lngTotalLinea, "##,##0")
 
                         ' An empty line ends the run at once; the Finally below closes the files,
                         ' and the stamping and compression steps are not reached.
@@ -418,7 +418,7 @@ Public Class frmValidador
 
                             Me.ValidarLinea = True
 
-                            If intLinea = 1 Then
+                            If lngLinea = 1 Then
 
                                 ' The header must split into exactly three parts on "||": type 1,
                                 ' reporting RNC, period. A wrong count stops the run at once.
@@ -427,20 +427,20 @@ Public Class frmValidador
                                 If aPipes.Length <> 3 Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - La Estructura del Identificador del Tipo de Línea 1 es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - La Estructura del Identificador del Tipo de Línea 1 es invalido.")
                                     Exit Sub
                                 End If
 
                                 If Not aPipes(0).Trim = "1" Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Identificador del Tipo de Línea 1 es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Identificador del Tipo de Línea 1 es invalido.")
                                 End If
 
                                 If Me.blnValidarRNC AndAlso Not RncValido(aPipes(1).Trim) Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El RNC del Agente de Retención es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El RNC del Agente de Retención es invalido.")
                                 End If
 
                                 Me.strRNC = aPipes(1).Trim
@@ -449,13 +449,13 @@ Public Class frmValidador
                                 If Val(Mid(aPipes(2).Trim, 1, 4)) < 2011 Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Año del Identificador del Tipo de Línea 1 es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Año del Identificador del Tipo de Línea 1 es invalido.")
                                 End If
 
                                 If Val(Mid(aPipes(2).Trim, 5, 2)) < 1 Or Val(Mid(aPipes(2).Trim, 5, 2)) > 12 Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Mes del Identificador del Tipo de Línea 1 es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Mes del Identificador del Tipo de Línea 1 es invalido.")
                                 End If
 
                                 ' Appending day 01 turns the yyyymm period into a full date, e.g.
@@ -464,7 +464,7 @@ Public Class frmValidador
                                 If Not DateTime.TryParseExact(aPipes(2).Trim & "01", "yyyyMMdd", Nothing, Globalization.DateTimeStyles.None, dtFechaEncab) Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Periodo del Identificador del Tipo de Línea 1 es invalido.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Periodo del Identificador del Tipo de Línea 1 es invalido.")
                                 End If
 
                                 Me.strPeriodo = aPipes(2).Trim
@@ -485,7 +485,7 @@ Public Class frmValidador
                                 End If
 
                                 ' Skips the detail checks; the header does not advance
-                                ' intSecLinea2.
+                                ' lngSecLinea2.
                                 Continue Do
 
                             End If
@@ -498,49 +498,49 @@ Public Class frmValidador
                             If aPipes.Length <> 6 Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - La Estructura del Identificador del Tipo de Línea 2 es invalido.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - La Estructura del Identificador del Tipo de Línea 2 es invalido.")
                                 Exit Sub
                             End If
 
                             If Not aPipes(0).Trim = "2" Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & ".  El Identificador del Tipo de Línea 2 es invalido.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & ".  El Identificador del Tipo de Línea 2 es invalido.")
                             End If
 
-                            ' intSecLinea2 advances on every detail line, valid or not, so one
+                            ' lngSecLinea2 advances on every detail line, valid or not, so one
                             ' wrong sequence number does not shift the expectation for later
                             ' lines. Val reads leading digits, so "01" matches 1.
-                            If Val(aPipes(1).Trim) <> intSecLinea2 Then
+                            If Val(aPipes(1).Trim) <> lngSecLinea2 Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & ".  La Secuencia de la Transacción No." & String.Format("{0}", intSecLinea2) & " es invalido.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & ".  La Secuencia de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es invalido.")
                             End If
 
                             If Me.blnValidarRNC AndAlso Not RncValido(aPipes(2).Trim) Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El RNC " & aPipes(2).Trim & " de la Transacción No." & String.Format("{0}", intSecLinea2) & " es invalido.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El RNC " & aPipes(2).Trim & " de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es invalido.")
                             End If
 
                             If aPipes(3).Trim = String.Empty Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - La Razón Social de la Transacción No." & String.Format("{0}", intSecLinea2) & " es requerida.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - La Razón Social de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es requerida.")
                             End If
 
                             If aPipes(4).Trim = String.Empty Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Monto de la Transacción No." & String.Format("{0}", intSecLinea2) & " es requerida.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Monto de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es requerida.")
                             ElseIf aPipes(4).Trim.Contains(",") Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Monto de la Transacción No." & String.Format("{0}", intSecLinea2) & " es invalido, tiene el caracter coma (,).")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Monto de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es invalido, tiene el caracter coma (,).")
                             ElseIf Not Double.TryParse(aPipes(4).Trim, dblValor) Then
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - El Monto de la Transacción No." & String.Format("{0}", intSecLinea2) & " es requerida.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - El Monto de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es requerida.")
                             End If
 
                             If DateTime.TryParseExact(aPipes(5).Trim, "yyyyMMdd", Nothing, Globalization.DateTimeStyles.None, dtFechaTrans) Then
@@ -550,12 +550,12 @@ Public Class frmValidador
                                 If Not Year(dtFechaEncab) = Year(dtFechaTrans) Or Not Month(dtFechaEncab) = Month(dtFechaTrans) Then
                                     Me.ValidarLinea = False
                                     lngErrores += 1
-                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - La Fecha de la Transacción No." & String.Format("{0}", intSecLinea2) & " no pertenece al periodo del Tipo de Linea 1.")
+                                    strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - La Fecha de la Transacción No." & String.Format("{0}", lngSecLinea2) & " no pertenece al periodo del Tipo de Linea 1.")
                                 End If
                             Else
                                 Me.ValidarLinea = False
                                 lngErrores += 1
-                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", intLinea) & " - La Fecha de la Transacción No." & String.Format("{0}", intSecLinea2) & " es invalida.")
+                                strBMensaje.AppendLine("Línea No." & String.Format("{0}", lngLinea) & " - La Fecha de la Transacción No." & String.Format("{0}", lngSecLinea2) & " es invalida.")
                             End If
 
                             'la linea 2 es valida
@@ -572,7 +572,7 @@ Public Class frmValidador
                             End If
 
                             'Incrementa secuencia interna del tipo de de linea 2
-                            intSecLinea2 += 1
+                            lngSecLinea2 += 1
 
                         Catch ex As Exception
                             ' Only the message is carried to the outer handler, which shows it in
